@@ -104,7 +104,7 @@ Public Class frmElririoSystemsUpdate
 
                 Dim myProc As New Process()
 
-                myProc.StartInfo.FileName = vDownloadPath & "\ELRIRIO%20PATCH.sfx.exe"
+                myProc.StartInfo.FileName = vDownloadPath.ToString.TrimEnd("\") & GetFileNameFromURL(vURL_Patch)
                 myProc.Start()
                 Call AddStatus("Files Update")
                 Call AddStatus("------Success-----")

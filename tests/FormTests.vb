@@ -107,6 +107,37 @@ Public Class FormTests
         End Using
     End Sub
 
+    ' Needs the stand-in update server (stubs/start.sh) serving UPDATES_FOLDER, and http_proxy pointing at it.
+    <Fact>
+    Public Sub DownloadFromWebFetchesAndStartsBothPackages()
+        Dim served As String = Path.Combine(Environment.GetEnvironmentVariable("UPDATES_FOLDER"), "admin", "ftpfiles", "updates")
+        Using form = ShowForm()
+            Assert.Equal({"Download Complete", "Download Complete"}, ClickClosingBoxes(form, form.cmdDownloadFromWeb))
+            Assert.Equal(File.ReadAllBytes(Path.Combine(served, "TIMEOFFICE.sfx.exe")), File.ReadAllBytes(Path.Combine(DownloadFolder, "TIMEOFFICE.sfx.exe")))
+            Dim patch As Byte() = File.ReadAllBytes(Path.Combine(served, "Elririo Patch.sfx.exe"))
+            Assert.Equal(patch, File.ReadAllBytes(Path.Combine(DownloadFolder, "Elririo%20Patch.sfx.exe")))
+            Dim size As String = WebFileDownloader.FormatFileSize(patch.Length)
+            Assert.Equal(size & " of " & size & " downloaded", form.lblProgressWebFiles.Text)
+            Assert.Equal(2, form.lstStatus.Items.Cast(Of String).Count(Function(item) item = "------Success-----"))
+            Dim log As String = Path.Combine(DownloadFolder, "started.log")
+            For wait = 1 To 100
+                If File.Exists(log) AndAlso File.ReadAllLines(log).Length = 2 Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Assert.Equal({"Elririo%20Patch.sfx.exe", "TIMEOFFICE.sfx.exe"}, File.ReadAllLines(log).OrderBy(Function(line) line))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DownloadOfAPackageTheServerLacksShowsTheErrorAndNoSuccessForIt()
+        Using form = ShowForm()
+            form.vURL_Patch = "http://www.updates.example/admin/ftpfiles/updates/Missing.sfx.exe"
+            Dim boxes As List(Of String) = ClickClosingBoxes(form, form.cmdDownloadFromWeb)
+            Assert.Contains(boxes, Function(text) text.StartsWith("An error has occured during download: "))
+            Assert.Equal(1, form.lstStatus.Items.Cast(Of String).Count(Function(item) item = "------Success-----"))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub FormatFileSizeRules()
         Assert.Equal("1023 bytes", WebFileDownloader.FormatFileSize(1023))
