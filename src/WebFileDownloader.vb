@@ -7,7 +7,7 @@ Public Class WebFileDownloader
     Public Event FileDownloadComplete()
     Public Event FileDownloadFailed(ByVal ex As Exception)
 
-    ' Downloads URL to the file Location in chunks, reporting through the events; returns when done or failed.
+    ' Downloads URL to the file Location in chunks, reporting through the events; on failure raises FileDownloadFailed and throws the error on to the caller.
     Public Sub DownloadFileWithProgress(ByVal URL As String, ByVal Location As String)
         Try
             Using response As WebResponse = WebRequest.Create(URL).GetResponse()
@@ -27,6 +27,7 @@ Public Class WebFileDownloader
             RaiseEvent FileDownloadComplete()
         Catch ex As Exception
             RaiseEvent FileDownloadFailed(ex)
+            Throw
         End Try
     End Sub
 

@@ -132,6 +132,8 @@ Public Class FormTests
     Public Sub DownloadOfAPackageTheServerLacksShowsTheErrorAndNoSuccessForIt()
         Using form = ShowForm()
             form.vURL_Patch = "http://www.updates.example/admin/ftpfiles/updates/Missing.sfx.exe"
+            ' A package of that name left from an earlier update is not started in its place.
+            File.Copy(Path.Combine(Environment.GetEnvironmentVariable("UPDATES_FOLDER"), "admin", "ftpfiles", "updates", "TIMEOFFICE.sfx.exe"), Path.Combine(DownloadFolder, "Missing.sfx.exe"))
             Dim boxes As List(Of String) = ClickClosingBoxes(form, form.cmdDownloadFromWeb)
             Assert.Contains(boxes, Function(text) text.StartsWith("An error has occured during download: "))
             Assert.Equal(1, form.lstStatus.Items.Cast(Of String).Count(Function(item) item = "------Success-----"))
