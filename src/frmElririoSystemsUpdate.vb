@@ -77,7 +77,7 @@ Public Class frmElririoSystemsUpdate
                 Call AddStatus("Downloading files....")
 
 
-                _Downloader.DownloadFileWithProgress(vURL, vDownloadPath.ToString.TrimEnd("\") & GetFileNameFromURL(vURL))
+                _Downloader.DownloadFileWithProgress(vURL, vDownloadPath.TrimEnd("\") & GetFileNameFromURL(vURL))
 
                 Call AddStatus("Download complete")
 
@@ -98,13 +98,13 @@ Public Class frmElririoSystemsUpdate
                 Call AddStatus("Downloading files....")
 
 
-                _Downloader.DownloadFileWithProgress(vURL_Patch, vDownloadPath.ToString.TrimEnd("\") & GetFileNameFromURL(vURL_Patch))
+                _Downloader.DownloadFileWithProgress(vURL_Patch, vDownloadPath.TrimEnd("\") & GetFileNameFromURL(vURL_Patch))
 
                 Call AddStatus("Download complete")
 
                 Dim myProc As New Process()
 
-                myProc.StartInfo.FileName = vDownloadPath.ToString.TrimEnd("\") & GetFileNameFromURL(vURL_Patch)
+                myProc.StartInfo.FileName = vDownloadPath.TrimEnd("\") & GetFileNameFromURL(vURL_Patch)
                 myProc.Start()
                 Call AddStatus("Files Update")
                 Call AddStatus("------Success-----")
